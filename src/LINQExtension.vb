@@ -193,8 +193,9 @@ Public Class AuctionInfoDataContext
     Private Shared mappingSource As MappingSource = New AttributeMappingSource
 
     Public Sub New()
-        ' Reads AuctionSKConnectionString from configuration, so a missing entry fails here.
-        MyBase.New(ConfigurationManager.ConnectionStrings("AuctionSKConnectionString").ConnectionString, mappingSource)
+        ' Reads AuctionSKConnectionString from configuration, so a missing entry fails here, and opens
+        ' it over SQLite through the SQL Server stand-in.
+        MyBase.New(New SqlServerOnSqlite.SqliteTSqlConnection(ConfigurationManager.ConnectionStrings("AuctionSKConnectionString").ConnectionString), mappingSource)
     End Sub
 
     Public Sub New(ByVal connection As String)
