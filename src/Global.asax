@@ -1,0 +1,1 @@
+<%@ Application Inherits="AuctionSite_Starter_Kit.Global_asax" %>
