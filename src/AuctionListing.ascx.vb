@@ -8,16 +8,16 @@ Public Class AuctionListing
         Dim context As New AuctionInfoDataContext
         'If the user doesn't select a category, no filter is applied.
         If String.IsNullOrEmpty(Request.QueryString("cat")) Then
-            ' Deferred query; it runs only when the list binds.
-            auctionList.DataSource = From au In context.Auctions _
+            ' The query runs here: Mono's ListView pages only an ICollection.
+            auctionList.DataSource = (From au In context.Auctions _
                                      Select au.auctionID, au.title, au.subTitle, au.startingPrice, _
-                                            imageID = au.Images.First.imageID
+                                            imageID = au.Images.First.imageID).ToList()
         Else
             ' Lists only auctions whose category name exactly matches the cat value.
-            auctionList.DataSource = From au In context.Auctions _
+            auctionList.DataSource = (From au In context.Auctions _
                                      Where au.Category.Name = Request.QueryString("cat") _
                                      Select au.auctionID, au.title, au.subTitle, au.startingPrice, _
-                                            imageID = au.Images.First.imageID
+                                            imageID = au.Images.First.imageID).ToList()
         End If
 
     End Sub
