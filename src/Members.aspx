@@ -65,7 +65,15 @@
                 <asp:Parameter Name="sortData" Type="String" />
             </SelectParameters>
         </asp:ObjectDataSource>
-        <asp:GridView ID="gvFind" runat="server" DataSourceID="odsFind" />
+        <asp:GridView ID="gvFind" runat="server" DataSourceID="odsFind" AutoGenerateColumns="False">
+            <Columns>
+                <asp:BoundField DataField="UserName" HeaderText="User name" />
+                <asp:BoundField DataField="Email" HeaderText="Email" />
+                <asp:BoundField DataField="Comment" HeaderText="Comment" />
+                <asp:CheckBoxField DataField="IsApproved" HeaderText="Approved" />
+                <asp:BoundField DataField="CreationDate" HeaderText="Created" />
+            </Columns>
+        </asp:GridView>
 
         <h3>Members by approval</h3>
         <asp:DropDownList ID="ddlApproved" runat="server" AutoPostBack="True">
