@@ -16,17 +16,17 @@ Public Class ListingTests
         b.Open("default.aspx")
         Dim seen As New List(Of String)
         Dim pages As New List(Of Integer)
+        Dim saved11 = saved.Last()
         Do
             pages.Add(Titles(b).Count)
             seen.AddRange(Titles(b))
-            Dim saved11 = saved.Last()
             If Titles(b).Contains(saved11.title) Then
                 Assert.Contains("Racket 11 sub Starting at $9.50", b.Text())
                 Assert.Contains("<a href='AuctionDetail.aspx?auctionID=" & saved11.auctionID & "'><img src='ImageHandler.ashx?imageID=" & saved11.Images.First().imageID & "'", b.Html)
             End If
-            Dim nextPage = Regex.Match(b.Html, "__doPostBack\(&#39;([^&]*)&#39;,&#39;&#39;\)"">" & (pages.Count + 1) & "</a>")
-            If Not nextPage.Success Then Exit Do
-            b.PostBack(nextPage.Groups(1).Value, "")
+            Dim nextPage = b.LinkTarget((pages.Count + 1).ToString())
+            If nextPage = "" Then Exit Do
+            b.PostBack(nextPage, "")
         Loop
         Assert.Equal(10, pages(0))
         Assert.All(pages, Sub(n) Assert.InRange(n, 1, 10))

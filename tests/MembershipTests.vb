@@ -51,13 +51,13 @@ Public Class MembershipTests
         Assert.Equal({"pending"}, Rows(b, "gvApproval").Select(Function(r) r(0)))
 
         b.PostBack("gvApproval", "Edit$" & RowIndex(b, "gvApproval", "pending"), "ddlApproved", "False")
-        b.PostBack(Regex.Match(b.Html, "__doPostBack\(&#39;(gvApproval\$ctl\d+\$ctl\d+)&#39;,&#39;&#39;\)"">Update").Groups(1).Value, "",
+        b.PostBack(b.LinkTarget("Update", "gvApproval\$"), "",
                    "ddlApproved", "False", b.InputNamed("gvApproval", "Approved"), "on")
         Assert.Empty(Rows(b, "gvApproval"))
 
         b.Open("Members.aspx")
         b.PostBack("gvAll", "Edit$" & RowIndex(b, "gvAll", "member"))
-        b.PostBack(Regex.Match(b.Html, "__doPostBack\(&#39;(gvAll\$ctl\d+\$ctl\d+)&#39;,&#39;&#39;\)"">Update").Groups(1).Value, "",
+        b.PostBack(b.LinkTarget("Update", "gvAll\$"), "",
                    b.InputNamed("gvAll", "Email"), "new@example.com", b.InputNamed("gvAll", "Comment"), "edited", b.InputNamed("gvAll", "Approved"), "on")
         Assert.Contains({"member", "new@example.com"}, Rows(b, "gvAll"))
 
@@ -74,7 +74,7 @@ Public Class MembershipTests
         b.CreateMember("roleuser", "secret1", "roleuser@example.com")
         For Each role In {"Buyers", "Sellers"}
             b.Open("Roles.aspx")
-            b.PostBack(Regex.Match(b.Html, "__doPostBack\(&#39;(dvNewRole\$ctl\d+)&#39;,&#39;&#39;\)"">Insert").Groups(1).Value, "", b.InputNamed("dvNewRole", "Role"), role)
+            b.PostBack(b.LinkTarget("Insert", "dvNewRole\$"), "", b.InputNamed("dvNewRole", "Role"), role)
         Next
         Site.Data().ExecuteCommand("INSERT INTO UsersInRoles (Username, Rolename, ApplicationName) VALUES ({0}, {1}, {2})", "roleuser", "Sellers", "/")
 

@@ -105,6 +105,13 @@ Public Class Browser
         Return Regex.Replace(WebUtility.HtmlDecode(plain), "\s+", " ")
     End Function
 
+    ''' <summary>
+    ''' The postback target of the link that reads text, within control when one is given.
+    ''' </summary>
+    Public Function LinkTarget(ByVal text As String, Optional ByVal control As String = "") As String
+        Return Regex.Match(Html, "__doPostBack\(&#39;(" & control & "[^&]*)&#39;,&#39;&#39;\)"">" & text & "</a>").Groups(1).Value
+    End Function
+
     Public Sub SignIn(ByVal userName As String, ByVal password As String)
         Open("Login.aspx")
         PostBack("", "", "Login1$UserName", userName, "Login1$Password", password, "Login1$LoginButton", "Log In")
@@ -118,7 +125,7 @@ Public Class Browser
         Dim fields As New List(Of String) From {InputNamed("dvNew", "User name"), userName, "dvNew$txtPassword", password,
             InputNamed("dvNew", "Email"), email, InputNamed("dvNew", "Question"), "Colour?", InputNamed("dvNew", "Answer"), "Blue", InputNamed("dvNew", "Comment"), "made by a test"}
         If approved Then fields.AddRange({InputNamed("dvNew", "Approved"), "on"})
-        Return PostBack(Regex.Match(Html, "__doPostBack\(&#39;(dvNew\$ctl\d+)&#39;,&#39;&#39;\)"">Insert").Groups(1).Value, "", fields.ToArray())
+        Return PostBack(LinkTarget("Insert", "dvNew\$"), "", fields.ToArray())
     End Function
 
     ''' <summary>
