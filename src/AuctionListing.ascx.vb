@@ -11,13 +11,13 @@ Public Class AuctionListing
             ' The query runs here: Mono's ListView pages only an ICollection.
             auctionList.DataSource = (From au In context.Auctions _
                                      Select au.auctionID, au.title, au.subTitle, au.startingPrice, _
-                                            imageID = au.Images.First.imageID).ToList()
+                                            imageID = CType(au.Images.First.imageID, Integer?)).ToList()
         Else
             ' Lists only auctions whose category name exactly matches the cat value.
             auctionList.DataSource = (From au In context.Auctions _
                                      Where au.Category.Name = Request.QueryString("cat") _
                                      Select au.auctionID, au.title, au.subTitle, au.startingPrice, _
-                                            imageID = au.Images.First.imageID).ToList()
+                                            imageID = CType(au.Images.First.imageID, Integer?)).ToList()
         End If
 
     End Sub

@@ -10,6 +10,7 @@ Public Class SaveItem
 
         dc.Auctions.InsertOnSubmit(item)
         dc.SubmitChanges()
+        Return True
     End Function
 
 End Class

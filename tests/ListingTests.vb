@@ -34,8 +34,8 @@ Public Class ListingTests
     End Sub
 
     <Fact>
-    Public Sub Every_category_links_to_a_listing_of_its_auctions_only()
-        Site.SaveAuction("Atlas", 2, Picture)
+    Public Sub Every_category_links_to_a_listing_of_its_auctions_only_with_or_without_a_picture()
+        Site.SaveAuction("Atlas", 2)
         Site.SaveAuction("Laptop", 3, Picture)
         Dim b As New Browser()
         b.Open("default.aspx")
