@@ -6,7 +6,9 @@
     <tr><td>Highest bid</td><td><asp:Label ID="label4" runat="server" /></td></tr>
     <tr><td>Bids</td><td><asp:Label ID="label5" runat="server" /> <asp:Label ID="linkbutton1" runat="server" style="cursor:pointer;text-decoration:underline" /></td></tr>
     <tr><td>Highest bidder</td><td><asp:Label ID="label6" runat="server" /></td></tr>
-    <tr><td>Your bid</td><td><asp:TextBox ID="textbox1" runat="server" /> <asp:Button ID="button1" runat="server" Text="Bid" /></td></tr>
+    <tr><td>Your bid</td><td><asp:TextBox ID="textbox1" runat="server" /> <asp:Button ID="button1" runat="server" Text="Bid" />
+        <asp:RequiredFieldValidator ID="requiredfieldvalidator1" runat="server" ControlToValidate="textbox1" Display="Dynamic" ErrorMessage="Enter your bid" />
+        <asp:CompareValidator ID="comparevalidator1" runat="server" ControlToValidate="textbox1" Display="Dynamic" Type="Double" Operator="GreaterThanEqual" ErrorMessage="Enter an amount no lower than the current price" /></td></tr>
     <tr><th colspan="2">Shipping</th></tr>
     <tr><td>Method</td><td><asp:Label ID="label7" runat="server" /></td></tr>
     <tr><td>Price</td><td><asp:Label ID="label8" runat="server" /></td></tr>

@@ -64,6 +64,15 @@ Partial Public Class AuctionDetails
     Protected WithEvents button1 As Global.System.Web.UI.WebControls.Button
 
     '''<summary>
+    '''comparevalidator1 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents comparevalidator1 As Global.System.Web.UI.WebControls.CompareValidator
+
+    '''<summary>
     '''label5 control.
     '''</summary>
     '''<remarks>

@@ -19,6 +19,11 @@ Partial Public Class AuctionDetails
             Where au.auctionID = CDbl(Request.QueryString("auctionID"))
             Select au
 
+        If Not auction.Any() Then
+            Response.StatusCode = 404
+            Visible = False
+            Return
+        End If
 
         ' Grab Feedbacks TOTAL SCORE /  NO OF SCORES =  AVERAGE SCORE
 
@@ -60,11 +65,11 @@ Partial Public Class AuctionDetails
             rate = rate / feedback.Count()
 
 
-            label02.Text = "Auction By " & HttpUtility.HtmlEncode(Membership.GetUser(auction.First().ownerID).UserName) & "<br> rating " & rate
+            label02.Text = "Auction By " & HttpUtility.HtmlEncode(Membership.GetUser(auction.First().ownerID)?.UserName) & "<br> rating " & rate
 
         Else
 
-            label02.Text = "Auction By " & HttpUtility.HtmlEncode(Membership.GetUser(auction.First().ownerID).UserName) & "<br> rating [unrated]"
+            label02.Text = "Auction By " & HttpUtility.HtmlEncode(Membership.GetUser(auction.First().ownerID)?.UserName) & "<br> rating [unrated]"
 
 
         End If
@@ -83,9 +88,13 @@ Partial Public Class AuctionDetails
 
             label4.Text = "No Bids"
 
+            comparevalidator1.ValueToCompare = at.startingPrice
+
         Else
 
             label4.Text = String.Format("{0:$0.00}", bidsTotal.FirstOrDefault.bidAmount)
+
+            comparevalidator1.ValueToCompare = bidsTotal.FirstOrDefault.bidAmount
 
 
         End If
@@ -108,7 +117,7 @@ Partial Public Class AuctionDetails
 
         If bids.Count > 0 Then
 
-            label6.Text = HttpUtility.HtmlEncode(Membership.GetUser(bidsTotal.FirstOrDefault.ownerID).UserName)
+            label6.Text = HttpUtility.HtmlEncode(Membership.GetUser(bidsTotal.FirstOrDefault.ownerID)?.UserName)
 
 
         Else
@@ -118,18 +127,19 @@ Partial Public Class AuctionDetails
 
         Dim s = shippingMethods.FirstOrDefault()
 
-        label7.Text = HttpUtility.HtmlEncode(s.Method)
+        label7.Text = HttpUtility.HtmlEncode(s?.Method)
 
-        label8.Text = String.Format("{0:$0.00}", s.Price)
+        label8.Text = String.Format("{0:$0.00}", s?.Price)
 
-        label9.Text = HttpUtility.HtmlEncode(s.DeliveryTime)
+        label9.Text = HttpUtility.HtmlEncode(s?.DeliveryTime)
 
-        label10.Text = HttpUtility.HtmlEncode(s.Restrictions)
+        label10.Text = HttpUtility.HtmlEncode(s?.Restrictions)
 
 
         label11.Text = HttpUtility.HtmlEncode(auction.FirstOrDefault.description)
 
-        Dim bidHistory = From bh In AIDC.Bids Where bh.auctionID = Request.QueryString("auctionID") Select bidder = Membership.GetUser(bh.ownerID).UserName, bh.bidAmount
+        ' Convert.ToString gives a member's UserName, and "" for a member since deleted.
+        Dim bidHistory = From bh In AIDC.Bids Where bh.auctionID = Request.QueryString("auctionID") Select bidder = Convert.ToString(Membership.GetUser(bh.ownerID)), bh.bidAmount
 
         repeater1.DataSource = bidHistory
 
@@ -140,6 +150,16 @@ Partial Public Class AuctionDetails
 
     Protected Sub button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles button1.Click
 
+
+        ' A bid needs a signed-in member and an amount that the validators accept.
+        If Membership.GetUser() Is Nothing Then
+            FormsAuthentication.RedirectToLoginPage()
+            Return
+        End If
+
+        If Not Page.IsValid Then
+            Return
+        End If
 
         Dim ADCB As New AuctionInfoDataContext
 

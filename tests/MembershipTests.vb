@@ -15,7 +15,7 @@ Public Class MembershipTests
             Select(Function(m) {m.Groups(1).Value, m.Groups(2).Value}).ToList()
     End Function
 
-    Private Shared Function RowIndex(ByVal b As Browser, ByVal grid As String, ByVal name As String) As Integer
+    Public Shared Function RowIndex(ByVal b As Browser, ByVal grid As String, ByVal name As String) As Integer
         Return Rows(b, grid).FindIndex(Function(r) r(0) = name)
     End Function
 

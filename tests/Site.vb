@@ -35,7 +35,7 @@ Public NotInheritable Class Site
             .categoryID = categoryID, .startingDate = DateTime.Now, .startingPrice = 9.5D, .reserveAmount = 20D,
             .dimensions = "1x2", .description = "About " & title}
         Dim ship As New Shipping With {.Method = "Post", .Price = 3D, .DeliveryTime = 2, .Restrictions = "None"}
-        Call New SaveItem().Save(item, ship, pictures.Select(Function(p) New Image With {.image = p}).ToList())
+        Assert.True(New SaveItem().Save(item, ship, pictures.Select(Function(p) New Image With {.image = p}).ToList()))
         Return item
     End Function
 End Class
@@ -126,6 +126,14 @@ Public Class Browser
             InputNamed("dvNew", "Email"), email, InputNamed("dvNew", "Question"), "Colour?", InputNamed("dvNew", "Answer"), "Blue", InputNamed("dvNew", "Comment"), "made by a test"}
         If approved Then fields.AddRange({InputNamed("dvNew", "Approved"), "on"})
         Return PostBack(LinkTarget("Insert", "dvNew\$"), "", fields.ToArray())
+    End Function
+
+    ''' <summary>
+    ''' Opens the auction's page and bids amount on it.
+    ''' </summary>
+    Public Function Bid(ByVal auctionID As Integer, ByVal amount As String) As String
+        Open("AuctionDetail.aspx?auctionID=" & auctionID)
+        Return PostBack("", "", "AuctionDetails1$textbox1", amount, "AuctionDetails1$button1", "Bid")
     End Function
 
     ''' <summary>
