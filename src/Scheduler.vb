@@ -27,7 +27,12 @@ Public Class Scheduler
 
     ' This code added by Visual Basic to correctly implement the disposable pattern.
     Protected Overridable Overloads Sub Dispose(ByVal disposing As Boolean)
-        'Do nothing
+        If Not Me.disposedValue Then
+            If disposing Then
+                StopMe()
+            End If
+        End If
+        Me.disposedValue = True
     End Sub
 
     ' This code added by Visual Basic to correctly implement the disposable pattern.
@@ -88,8 +93,9 @@ AlreadyStopped:
         Try
             Dim sValue as string
             Debug.Print("--- Pinging Server ---")
-            Dim wc As New Net.WebClient
-            sValue = wc.DownloadString("Http://localhost:49447/default.aspx")
+            Using wc As New Net.WebClient
+                sValue = wc.DownloadString("Http://localhost:49447/default.aspx")
+            End Using
 
 
         Catch ex As Exception
