@@ -91,10 +91,9 @@ AlreadyStopped:
         ' Any request failure is swallowed so the loop keeps running. The page content is not
         ' used.
         Try
-            Dim sValue as string
             Debug.Print("--- Pinging Server ---")
             Using wc As New Net.WebClient
-                sValue = wc.DownloadString("Http://localhost:49447/default.aspx")
+                wc.DownloadString("Http://localhost:49447/default.aspx")
             End Using
 
 
