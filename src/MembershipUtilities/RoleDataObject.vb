@@ -88,43 +88,43 @@ Public Class RoleData
 
   Public Property NumberOfUsersInRole() As Integer
     Get
-      Return numberOfUsersInRole_Renamed
+      Return _numberOfUsersInRole
     End Get
     Set(ByVal Value As Integer)
-      numberOfUsersInRole_Renamed = Value
+      _numberOfUsersInRole = Value
     End Set
   End Property
-  Private numberOfUsersInRole_Renamed As Integer
+  Private _numberOfUsersInRole As Integer
   <DataObjectFieldAttribute(True)> _
 Public Property RoleName() As String
     Get
-      Return roleName_Renamed
+      Return _roleName
     End Get
     Set(ByVal Value As String)
-      roleName_Renamed = Value
+      _roleName = Value
     End Set
   End Property
-  Private roleName_Renamed As String
+  Private _roleName As String
 
   Public Property UserName() As String
     Get
-      Return userName_Renamed
+      Return _userName
     End Get
     Set(ByVal Value As String)
-      userName_Renamed = Value
+      _userName = Value
     End Set
   End Property
-  Private userName_Renamed As String
+  Private _userName As String
 
   Public Property UserInRole() As Boolean
     Get
-      Return userInRole_Renamed
+      Return _userInRole
     End Get
     Set(ByVal Value As Boolean)
-      userInRole_Renamed = Value
+      _userInRole = Value
     End Set
   End Property
-  Private userInRole_Renamed As Boolean
+  Private _userInRole As Boolean
 
 End Class
 
